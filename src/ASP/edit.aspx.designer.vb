@@ -6,6 +6,7 @@ Namespace ASP
 
     Public Class admin_customimages_edit_aspx
         Inherits Global.admin_customimages_edit
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
         Private Shared __fileDependencies As Object
