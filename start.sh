@@ -1,7 +1,7 @@
 #!/usr/bin/env bash
 # Builds the site and serves it on http://127.0.0.1:$PORT (8080 unless set) until stopped:
 # mono-fastcgi-server4 behind nginx. SITE is the folder served: src/ unless set; another folder gets
-# a copy of src/ without its database and uploaded images.
+# a copy of src/ without its database and uploaded images, where its own newer files stay.
 set -e
 ROOT=$(cd "$(dirname "$0")" && pwd)
 PORT=${PORT:-8080}
@@ -11,7 +11,7 @@ for project in src/App.vbproj stubs/Logon/Logon.vbproj; do
 done
 if [ "$SITE" != "$ROOT/src" ]; then
     mkdir -p "$SITE"
-    tar -C "$ROOT/src" --exclude=./obj --exclude='*.db' --exclude=./images/lookupimages --exclude=./mobile -cf - . | tar -C "$SITE" -xf -
+    tar -C "$ROOT/src" --exclude=./obj --exclude='*.db' --exclude=./images/lookupimages --exclude=./mobile -cf - . | tar -C "$SITE" --keep-newer-files -xf -
 fi
 mkdir -p "$SITE/images/lookupimages" "$SITE/mobile/images/lookupimages"
 [ -f "$SITE/App_Data/app.db" ] || sqlite3 "$SITE/App_Data/app.db" < "$ROOT/src/App_Data/schema.sql"

@@ -30,10 +30,14 @@ Public Class EditPageTests
     End Sub
 
     <Fact>
-    Public Sub UserWithoutTheRoleGoesToTheErrorPage()
+    Public Sub UserWithoutTheRoleSeesTheErrorPage()
         site.Query("INSERT INTO SecurityAdminRoles VALUES (@p0, @p1)", "other", "Another Role")
-        Dim response As HttpResponseMessage = site.SignIn("other").GetAsync("/admin/customimages/edit.aspx").Result
-        Assert.Equal("/error/nonsecurityadmin.aspx", response.RequestMessage.RequestUri.AbsolutePath)
+        Dim client As HttpClient = site.SignIn("other")
+        For Each page As String In {"/admin/customimages/edit.aspx", "/admin/customimages/default.aspx"}
+            Dim response As HttpResponseMessage = client.GetAsync(page).Result
+            Assert.Equal("/error/nonsecurityadmin.aspx", response.RequestMessage.RequestUri.AbsolutePath)
+            Assert.Contains("it needs a security administrator role", SiteFixture.Html(response))
+        Next
     End Sub
 
 End Class

@@ -15,12 +15,19 @@ Public Class SiteFixture
     Private ReadOnly host As Process
 
     Public Sub New()
+        Me.New(False)
+    End Sub
+
+    ''' <summary>passiveNode: the site's PassiveNode setting.</summary>
+    Friend Sub New(ByVal passiveNode As Boolean)
         Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
         listener.Start()
         Dim port As Integer = CType(listener.LocalEndpoint, IPEndPoint).Port
         listener.Stop()
         BaseAddress = New Uri("http://127.0.0.1:" & port)
+        Directory.CreateDirectory(Site)
+        File.WriteAllText(Path.Combine(Site, "web.config"), File.ReadAllText(Path.Combine(root, "src", "web.config")).Replace("key=""PassiveNode"" value=""false""", "key=""PassiveNode"" value=""" & passiveNode.ToString().ToLower() & """"))
         Dim start As New ProcessStartInfo("bash", Path.Combine(root, "start.sh")) With {.UseShellExecute = False}
         start.EnvironmentVariables("SITE") = Site
         start.EnvironmentVariables("PORT") = port.ToString()
@@ -75,6 +82,14 @@ Public Class SiteFixture
         If accountType IsNot Nothing Then form.Add(New StringContent(accountType), "AccountType")
         If fileName IsNot Nothing Then form.Add(New ByteArrayContent(fileBytes), "RadUpload1", fileName)
         Return client.PostAsync(page.RequestMessage.RequestUri, form).Result
+    End Function
+
+    ''' <summary>Opens the list and chooses the account type named accountType, as a user clicks it.</summary>
+    Public Shared Function OpenEdit(ByVal client As HttpClient, ByVal accountType As String) As HttpResponseMessage
+        Dim list As HttpResponseMessage = client.GetAsync("/admin/customimages/default.aspx").Result
+        Dim link As Match = Regex.Match(Html(list), "__doPostBack\(&#39;([^&]+)&#39;,&#39;&#39;\)"">" & Regex.Escape(accountType) & "</a>")
+        Assert.True(link.Success, accountType & " is not in the list")
+        Return PostBack(client, list, link.Groups(1).Value)
     End Function
 
     Public Shared Function Html(ByVal response As HttpResponseMessage) As String
