@@ -91,12 +91,12 @@ Partial Class admin_customimages_edit
                         ' name skips both deletes.
                         Dim replacedFileName As String = Path.GetFileName(OriginalImageFileName.Text)
 
-                        If replacedFileName <> "" AndAlso File.Exists(HttpContext.Current.Server.MapPath("\images\lookupimages\" + replacedFileName)) Then
-                            File.Delete(HttpContext.Current.Server.MapPath("\images\lookupimages\" + replacedFileName))
+                        If replacedFileName <> "" AndAlso File.Exists(HttpContext.Current.Server.MapPath("/images/lookupimages/" + replacedFileName)) Then
+                            File.Delete(HttpContext.Current.Server.MapPath("/images/lookupimages/" + replacedFileName))
                         End If
 
-                        If replacedFileName <> "" AndAlso File.Exists(HttpContext.Current.Server.MapPath("\mobile\images\lookupimages\" + replacedFileName)) Then
-                            File.Delete(HttpContext.Current.Server.MapPath("\mobile\images\lookupimages\" + replacedFileName))
+                        If replacedFileName <> "" AndAlso File.Exists(HttpContext.Current.Server.MapPath("/mobile/images/lookupimages/" + replacedFileName)) Then
+                            File.Delete(HttpContext.Current.Server.MapPath("/mobile/images/lookupimages/" + replacedFileName))
                         End If
 
                     End If

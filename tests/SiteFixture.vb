@@ -80,7 +80,11 @@ Public Class SiteFixture
         form.Add(New StringContent(eventTarget), "__EVENTTARGET")
         form.Add(New StringContent(""), "__EVENTARGUMENT")
         If accountType IsNot Nothing Then form.Add(New StringContent(accountType), "AccountType")
-        If fileName IsNot Nothing Then form.Add(New ByteArrayContent(fileBytes), "RadUpload1", fileName)
+        If fileName IsNot Nothing Then
+            Dim file As New ByteArrayContent(fileBytes)
+            file.Headers.ContentType = New Headers.MediaTypeHeaderValue("application/octet-stream")
+            form.Add(file, "RadUpload1", fileName)
+        End If
         Return client.PostAsync(page.RequestMessage.RequestUri, form).Result
     End Function
 
