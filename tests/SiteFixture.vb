@@ -18,7 +18,7 @@ Public Class SiteFixture
         Me.New(False)
     End Sub
 
-    ''' <summary>passiveNode: the site's PassiveNode setting.</summary>
+    ''' <summary>passiveNode: the site's PassiveNode setting is on.</summary>
     Friend Sub New(ByVal passiveNode As Boolean)
         Dim root As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
         Dim listener As New TcpListener(IPAddress.Loopback, 0)
@@ -27,7 +27,9 @@ Public Class SiteFixture
         listener.Stop()
         BaseAddress = New Uri("http://127.0.0.1:" & port)
         Directory.CreateDirectory(Site)
-        File.WriteAllText(Path.Combine(Site, "web.config"), File.ReadAllText(Path.Combine(root, "src", "web.config")).Replace("key=""PassiveNode"" value=""false""", "key=""PassiveNode"" value=""" & passiveNode.ToString().ToLower() & """"))
+        If passiveNode Then
+            File.WriteAllText(Path.Combine(Site, "web.config"), File.ReadAllText(Path.Combine(root, "src", "web.config")).Replace("key=""PassiveNode"" value=""false""", "key=""PassiveNode"" value=""true"""))
+        End If
         Dim start As New ProcessStartInfo("bash", Path.Combine(root, "start.sh")) With {.UseShellExecute = False}
         start.EnvironmentVariables("SITE") = Site
         start.EnvironmentVariables("PORT") = port.ToString()
