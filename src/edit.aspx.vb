@@ -44,8 +44,8 @@ Partial Class admin_customimages_edit
 
     Protected Sub SaveButton_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SaveButton.Click
 
-        Dim FileName As String = ""
-        Dim OriginalFileName As String = ""
+        Dim imageFolder As String = ""
+        Dim uploadedFileName As String = ""
 
         ' If any file is invalid, nothing is saved, including the name change.
         If RadUpload1.InvalidFiles.Count > 0 Then
@@ -61,30 +61,30 @@ Partial Class admin_customimages_edit
 
                 Dim uploadedFile As Telerik.Web.UI.UploadedFile
                 For Each uploadedFile In RadUpload1.UploadedFiles
-                    FileName = Server.MapPath("~/images/lookupimages/")
-                    OriginalFileName = uploadedFile.GetName
+                    imageFolder = Server.MapPath("~/images/lookupimages/")
+                    uploadedFileName = uploadedFile.GetName
 
                     ' Need to retrieve byte data regardless of what the user is doing, ie updating the image file or not
-                    Dim existingFileName As String = Server.MapPath("~/images/lookupimages/" + OriginalFileName.ToString)
+                    Dim existingFileName As String = Server.MapPath("~/images/lookupimages/" + uploadedFileName)
                     Dim dataFile As Byte() = Nothing
                     ' If the image is not on disk, dataFile stays Nothing and is passed that way.
                     If IO.File.Exists(existingFileName) Then
                         dataFile = IO.File.ReadAllBytes(existingFileName)
                     End If
 
-                    UpdateAccountType(Session("AccountTypeID"), AccountType.Text, OriginalImageFileName.Text, OriginalFileName, dataFile)
+                    UpdateAccountType(Session("AccountTypeID"), AccountType.Text, OriginalImageFileName.Text, uploadedFileName, dataFile)
 
                     dataFile = Nothing
 
                     ' And also copy the file to the mobile images folder
-                    Dim mobileFileName As String = Server.MapPath("~/mobile/images/lookupimages/")
+                    Dim mobileImageFolder As String = Server.MapPath("~/mobile/images/lookupimages/")
                     ' Overwrite is on, so an older mobile copy with this name is replaced. If the
                     ' source file is missing, File.Copy throws.
-                    File.Copy(FileName + "\" + OriginalFileName.ToString, mobileFileName + "\" + OriginalFileName.ToString, True)
+                    File.Copy(imageFolder + "\" + uploadedFileName, mobileImageFolder + "\" + uploadedFileName, True)
 
                     ' The old image is deleted only when the uploaded name differs from the stored
                     ' one. A same-name upload keeps its file in both folders.
-                    If OriginalImageFileName.Text <> OriginalFileName.ToString Then
+                    If OriginalImageFileName.Text <> uploadedFileName Then
 
                         ' GetFileName keeps only the last path segment of the stored name, so the
                         ' deletes below look only inside the two lookupimages folders. A blank
@@ -121,14 +121,13 @@ Partial Class admin_customimages_edit
         Dim i As Integer = 1
         Dim uploadedFile As UploadedFile = e.UploadedFile
         Dim alternativePathOnServer As String
-        Dim alternatePath As String = Server.MapPath(RadUpload1.TargetFolder)
-        alternativePathOnServer = Path.Combine(alternatePath, uploadedFile.GetNameWithoutExtension() & i.ToString() & uploadedFile.GetExtension())
+        Dim targetFolder As String = Server.MapPath(RadUpload1.TargetFolder)
+        alternativePathOnServer = Path.Combine(targetFolder, uploadedFile.GetNameWithoutExtension() & i.ToString() & uploadedFile.GetExtension())
 
         While (File.Exists(alternativePathOnServer))
-            ' Only the increment of i matters here; the Math.Max result is discarded. For
-            ' "logo.png" the names tried are "logo1.png", "logo2.png" and so on until one is free.
-            Math.Max(Threading.Interlocked.Increment(i), i - 1)
-            alternativePathOnServer = Path.Combine(alternatePath, uploadedFile.GetNameWithoutExtension() & i.ToString() & uploadedFile.GetExtension())
+            ' For "logo.png" the names tried are "logo1.png", "logo2.png" and so on until one is free.
+            i += 1
+            alternativePathOnServer = Path.Combine(targetFolder, uploadedFile.GetNameWithoutExtension() & i.ToString() & uploadedFile.GetExtension())
         End While
         uploadedFile.SaveAs(alternativePathOnServer)
     End Sub
