@@ -85,24 +85,13 @@ Namespace ASP
             Dim ctrl As New HtmlHead("head")
             Me.Head1 = ctrl
             ctrl.ID = "Head1"
-            Dim stylesheetLink As HtmlLink = __BuildControl__control3()
-            Dim menuLink As HtmlLink
-            Dim scripts As LiteralControl
-            Dim title As HtmlTitle
-            Dim headLiteral As Literal
-            Dim codeBlock As Telerik.Web.UI.RadCodeBlock
             Dim parser As IParserAccessor = ctrl
-            parser.AddParsedSubObject(stylesheetLink)
-            menuLink = __BuildControl__control4()
-            parser.AddParsedSubObject(menuLink)
-            scripts = __BuildControl__control5()
-            parser.AddParsedSubObject(scripts)
-            title = __BuildControl__control6()
-            parser.AddParsedSubObject(title)
-            headLiteral = __BuildControllitHead()
-            parser.AddParsedSubObject(headLiteral)
-            codeBlock = __BuildControlRadCodeBlock1()
-            parser.AddParsedSubObject(codeBlock)
+            parser.AddParsedSubObject(__BuildControl__control3())
+            parser.AddParsedSubObject(__BuildControl__control4())
+            parser.AddParsedSubObject(__BuildControl__control5())
+            parser.AddParsedSubObject(__BuildControl__control6())
+            parser.AddParsedSubObject(__BuildControllitHead())
+            parser.AddParsedSubObject(__BuildControlRadCodeBlock1())
             Return ctrl
         End Function
 
